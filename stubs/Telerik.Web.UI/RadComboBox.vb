@@ -59,13 +59,14 @@ Namespace Telerik.Web.UI
         End Sub
 
         Protected Overrides Sub RenderContents(writer As HtmlTextWriter)
+            Dim selected = SelectedItem
             For Each i In Items
                 If CheckBoxes Then
                     writer.Write("<label><input type=""checkbox"" name=""{0}"" value=""{1}""{2}{3} />{4}</label> ", UniqueID, HttpUtility.HtmlAttributeEncode(i.Value),
                                  If(i.Checked, " checked=""checked""", ""), If(IsEnabled, "", " disabled=""disabled"""), HttpUtility.HtmlEncode(i.Text))
                 Else
                     writer.Write("<option value=""{0}""{1}>{2}</option>", HttpUtility.HtmlAttributeEncode(i.Value),
-                                 If(i Is SelectedItem, " selected=""selected""", ""), HttpUtility.HtmlEncode(i.Text))
+                                 If(i Is selected, " selected=""selected""", ""), HttpUtility.HtmlEncode(i.Text))
                 End If
             Next
         End Sub
