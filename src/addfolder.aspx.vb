@@ -16,31 +16,31 @@ Partial Public Class hosts_addfolder
             litHead.Text = Environment.NewLine + Passwordstate.Common.ReturnCSSStyling()
 
             Dim TopLevelFolder As Boolean = False
-            Session("InheritingPermissions") = False
+            ViewState("InheritingPermissions") = False
             QuerySites()
             QueryHostTypes()
             QueryOperatingSystems("")
 
             ' if there is a ParentHostID, query the permssion propagation settings
-            Session("ParentHostID") = Request.QueryString("HostID")
+            ViewState("ParentHostID") = Request.QueryString("HostID")
 
-            If Session("ParentHostID") = "0" Then TopLevelFolder = True
+            If ViewState("ParentHostID") = "0" Then TopLevelFolder = True
 
             If TopLevelFolder = False Then
 
-                Session("InheritingPermissions") = True
+                ViewState("InheritingPermissions") = True
 
                 Dim dt_PropagationSettings As New DataTable
-                dt_PropagationSettings = Passwordstate.Host.QueryParentFolderPropagatingPermissions(Session("ParentHostID"), True)
+                dt_PropagationSettings = Passwordstate.Host.QueryParentFolderPropagatingPermissions(ViewState("ParentHostID"), True)
 
                 If dt_PropagationSettings.Rows.Count = 0 Then
                     ' DO NOTHING AS CONFUSES USERS
                 Else
                     For Each _dr As DataRow In dt_PropagationSettings.Rows
-                        Session("InheritingPermissions") = _dr("PropagatePermissions")
+                        ViewState("InheritingPermissions") = _dr("PropagatePermissions")
                         Session("TopLevelFolderID") = _dr("HostID")
 
-                        If Session("InheritingPermissions") = "True" Then
+                        If ViewState("InheritingPermissions") = "True" Then
                             PropagatePermissions.Checked = True
                             PropagatePermissions.Enabled = False
                             PropagatePermissions.ToolTip = "This Folder is inheriting permissions from a Parent Folder"
@@ -51,7 +51,7 @@ Partial Public Class hosts_addfolder
 
                 ' Need to set the parent folder Site ID, if the parent folder has the site ID filled in
                 Dim _ReturnedSiteID As String = ""
-                _ReturnedSiteID = Passwordstate.Host.QueryParentFolderSiteID(Session("ParentHostID"), True)
+                _ReturnedSiteID = Passwordstate.Host.QueryParentFolderSiteID(ViewState("ParentHostID"), True)
 
                 If _ReturnedSiteID <> "0" Then
                     Sites.SelectedValue = _ReturnedSiteID
@@ -163,7 +163,7 @@ Partial Public Class hosts_addfolder
 
         dt_OperatingSystems = Passwordstate.OperatingSystem.QueryOperatingSystems(HostTypeID, "")
 
-        If dt_OperatingSystems.Rows.Count = 0 Then
+        If dt_OperatingSystems.Rows.Count = 0 And HostTypeID = "" Then
             HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodBase.GetCurrentMethod.Name.ToString
             Response.Redirect("/error/recordnotfound.aspx", False)
         Else
@@ -239,8 +239,8 @@ Partial Public Class hosts_addfolder
         Dim _HostID As Integer = Passwordstate.Host.AddHostFolder(Sites.SelectedValue, FolderName.Text, Description.Text, PropagatePermissions.Checked, HostsFilter.Checked, HostNameMatch.Text, TagMatch.Text, HostTypes.SelectedItem.Text, OperatingSystemsSelected, DatabaseServerTypeSelected, RadEditor1.Content)
 
         ' if no ParentHostID, then we are adding a new root node, so set the permissions, otherwise inherit from parent
-        If Session("InheritingPermissions") = True Then
-            Passwordstate.Host.CopyFolderPermissions(Session("ParentHostID"), _HostID)
+        If ViewState("InheritingPermissions") = True Then
+            Passwordstate.Host.CopyFolderPermissions(ViewState("ParentHostID"), _HostID)
         End If
 
         If HostsFilter.Checked Then
@@ -256,7 +256,7 @@ Partial Public Class hosts_addfolder
 
         End If
 
-        Passwordstate.Host.AddTreeViewStateRecord(_HostID, Session("ParentHostID"))
+        Passwordstate.Host.AddTreeViewStateRecord(_HostID, ViewState("ParentHostID"))
         Passwordstate.Host.UpdateTreeViewExpandStatus(_HostID, True)
 
         Session("HostID") = _HostID

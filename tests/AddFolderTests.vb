@@ -66,6 +66,7 @@ Public Class AddFolderTests
             "'prod', 1, 'Ubuntu', 'MySQL'), (0, 0, 'web{0}5', 'prod', 1, 'Debian', 'Oracle'), (0, 1, 'web{0}6', 'prod', 1, 'Debian', 'MySQL'), " &
             "(1, 0, 'web{0}7', 'prod', 1, 'Debian', 'MySQL');", Unique, parent))
         Page.Open(parent)
+        Call New Site().Open(top) ' a second window of the same session, for another parent
         Page.Post("HostsFilter", "", "HostsFilter", "on")
         Page.Post("HostTypes", "", "HostsFilter", "on", "HostTypes", "1")
         Page.Post("RadTabStrip1", "1", "HostsFilter", "on", "HostTypes", "1", "FolderName", "New", "Description", "Desc",

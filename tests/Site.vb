@@ -2,11 +2,11 @@
 Public Class Site
 
     Public Shared ReadOnly Root As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
-    Private ReadOnly Client As New HttpClient()
+    Private Shared ReadOnly Client As New HttpClient()
     Private Url As String
     Public Html As String
 
-    Public Sub New()
+    Shared Sub New()
         Client.DefaultRequestHeaders.Add("User-Agent", "Mozilla/5.0 (X11; Linux x86_64) Chrome/120.0 Safari/537.36")
     End Sub
 
