@@ -30,7 +30,7 @@ Partial Public Class hosts_addfolder
 
                 ViewState("InheritingPermissions") = True
 
-                Dim dt_PropagationSettings As New DataTable
+                Dim dt_PropagationSettings As DataTable
                 dt_PropagationSettings = Passwordstate.Host.QueryParentFolderPropagatingPermissions(ViewState("ParentHostID"), True)
 
                 If dt_PropagationSettings.Rows.Count = 0 Then
@@ -116,9 +116,7 @@ Partial Public Class hosts_addfolder
         Dim rcbItem As RadComboBoxItem
         Dim j As Integer = 0
 
-        Dim ReturnCode As String = ""
-        Dim dt_hosttypes As New DataTable
-        Dim Cleanup As String = ""
+        Dim dt_hosttypes As DataTable
 
         dt_hosttypes = Passwordstate.HostType.QueryHostTypes({""})
 
@@ -154,9 +152,7 @@ Partial Public Class hosts_addfolder
         Dim rcbItem As RadComboBoxItem
         Dim j As Integer = 0
 
-        Dim ReturnCode As String = ""
-        Dim dt_OperatingSystems As New DataTable
-        Dim DivRecord As String = ""
+        Dim dt_OperatingSystems As DataTable
         Dim LastRecord As String = ""
 
         OperatingSystems.Items.Clear()
@@ -245,7 +241,7 @@ Partial Public Class hosts_addfolder
 
         If HostsFilter.Checked Then
 
-            Dim dt_MatchingHosts As New DataTable
+            Dim dt_MatchingHosts As DataTable
             dt_MatchingHosts = Passwordstate.Host.QueryHostsForFolderInclusion(HostNameMatch.Text, TagMatch.Text, HostTypes.SelectedItem.Text, OperatingSystemsSelected, DatabaseServerTypeSelected, Sites.SelectedValue)
 
             For Each _dr As DataRow In dt_MatchingHosts.Rows
