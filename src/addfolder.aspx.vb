@@ -121,7 +121,7 @@ Partial Public Class hosts_addfolder
         dt_hosttypes = Passwordstate.HostType.QueryHostTypes({""})
 
         If dt_hosttypes.Rows.Count = 0 Then
-            HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodBase.GetCurrentMethod.Name.ToString
+            HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodBase.GetCurrentMethod.Name
             Response.Redirect("/error/recordnotfound.aspx", False)
         Else
 
@@ -160,7 +160,7 @@ Partial Public Class hosts_addfolder
         dt_OperatingSystems = Passwordstate.OperatingSystem.QueryOperatingSystems(HostTypeID, "")
 
         If dt_OperatingSystems.Rows.Count = 0 And HostTypeID = "" Then
-            HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodBase.GetCurrentMethod.Name.ToString
+            HttpContext.Current.Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodBase.GetCurrentMethod.Name
             Response.Redirect("/error/recordnotfound.aspx", False)
         Else
 
@@ -201,7 +201,7 @@ Partial Public Class hosts_addfolder
         Dim script As String
 
         script = "FolderSaved(" & Session("HostID") & ", 'True');"
-        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "CloseWindow", script.ToString, True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", script, True)
 
     End Sub
 
@@ -212,7 +212,7 @@ Partial Public Class hosts_addfolder
         Dim script As String
 
         script = "FolderSaved(" & Session("HostID") & ", 'False');"
-        ScriptManager.RegisterStartupScript(Me, Me.[GetType](), "CloseWindow", script.ToString, True)
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", script, True)
 
     End Sub
 
